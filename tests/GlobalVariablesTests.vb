@@ -1,9 +1,12 @@
 ' The module's state is shared and subscriptions stay: all tests live in this one class so that
 ' they run one after another, each sets its own starting values and reads only its own subscriber.
 Public Class GlobalVariablesTests
-    Private Function Subscribe() As List(Of String)
+    Private Function Subscribe(Optional times As Integer = 1) As List(Of String)
         Dim got As New List(Of String)
-        SubscribeToPropertyChanged(Sub(n, v) got.Add(n & "=" & v.ToString()))
+        Dim callback As Action(Of String, Object) = Sub(n, v) got.Add(n & "=" & v.ToString())
+        For i = 1 To times
+            SubscribeToPropertyChanged(callback)
+        Next
         Return got
     End Function
 
@@ -31,10 +34,7 @@ Public Class GlobalVariablesTests
     <Fact>
     Public Sub SubscribingTwiceDeliversTwice()
         vBoolColaCargada = False
-        Dim got As New List(Of String)
-        Dim callback As Action(Of String, Object) = Sub(n, v) got.Add(n & "=" & v.ToString())
-        SubscribeToPropertyChanged(callback)
-        SubscribeToPropertyChanged(callback)
+        Dim got = Subscribe(times:=2)
         vBoolColaCargada = True
         Assert.Equal({"vBoolColaCargada=True", "vBoolColaCargada=True"}, got)
     End Sub
