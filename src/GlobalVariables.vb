@@ -36,14 +36,14 @@ Public Module GlobalVariables
     ''' The second argument is the stored field, updated in place. Returns True only when the stored
     ''' value changed.
     ''' </summary>
-    Friend Function SetIfChanged(Of T)(value As T, ByRef newValue As T) As Boolean
-        If value Is Nothing And newValue Is Nothing Then Return False
-        If value Is Nothing And newValue IsNot Nothing Then
-            newValue = value
+    Friend Function SetIfChanged(Of T)(value As T, ByRef storedValue As T) As Boolean
+        If value Is Nothing And storedValue Is Nothing Then Return False
+        If value Is Nothing And storedValue IsNot Nothing Then
+            storedValue = value
             Return True
         End If
-        If Not value.Equals(newValue) Then
-            newValue = value
+        If Not value.Equals(storedValue) Then
+            storedValue = value
             Return True
         End If
         Return False
